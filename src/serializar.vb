@@ -21,7 +21,7 @@ Public Class Serializar
         Dim writer As JsonTextWriter = New JsonTextWriter(sw)
         ' Dates are written converted to the server's local time.
         writer.DateTimeZoneHandling = DateTimeZoneHandling.Local
-        writer.QuoteChar = Chr(34)
+        writer.QuoteChar = ControlChars.Quote
 
         serializer.Serialize(writer, value)
         str = sw.ToString()
